@@ -358,7 +358,7 @@ Public Class BasePage
     Protected Sub SaveClick_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveClick.Click
 
         If Filename.Text <> String.Empty Then
-            FileObjectSerializer.SaveObject(CurrentFileTree, Server.MapPath("\files\") & Filename.Text & ".dat", False)
+            FileObjectSerializer.SaveObject(CurrentFileTree, Server.MapPath("~/files/") & Filename.Text & ".dat", False)
         End If
         GetSavedTrees()
 
@@ -370,10 +370,10 @@ Public Class BasePage
 
         FileList.Items.Add("< choose >")
 
-        Dim filedirectories As String() = FileObjectSerializer.LoadFiles(Server.MapPath("\files\"))
+        Dim filedirectories As String() = FileObjectSerializer.LoadFiles(Server.MapPath("~/files/"))
 
         For i As Integer = 0 To filedirectories.Length - 1
-            FileList.Items.Add(New ListItem(filedirectories(i).Replace(Server.MapPath("\files\"), ""), filedirectories(i)))
+            FileList.Items.Add(New ListItem(filedirectories(i).Replace(Server.MapPath("~/files/"), ""), filedirectories(i)))
         Next
 
 
