@@ -57,11 +57,7 @@ Public Class SitePage
         Load(client.GetAsync(Url).Result)
     End Sub
 
-    Private Shared ReadOnly Property Url() As String
-        Get
-            Return "http://127.0.0.1:" & Site.Port & "/Default.aspx"
-        End Get
-    End Property
+    Private Shared ReadOnly Url As String = "http://127.0.0.1:" & Site.Port & "/Default.aspx"
 
     ''' <summary>Posts the form; eventTarget names a dropdown's postback, or a button's name is given as a field.</summary>
     Public Sub Post(ByVal eventTarget As String, ByVal ParamArray changes As String())
