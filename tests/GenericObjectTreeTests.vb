@@ -21,10 +21,9 @@ Public Class GenericObjectTreeTests
         Dim last As String = root.AddChild("last")
         Dim nested As String = tree.FindNodeByUniqueIdentifier(first).AddChild("nested")
 
-        ' BasePage reads the result as a Boolean: True draws the last child's frame.
-        Assert.False(CBool(tree.ShouldDisplayLast(first)))
-        Assert.True(CBool(tree.ShouldDisplayLast(last)))
-        Assert.True(CBool(tree.ShouldDisplayLast(nested)))
+        Assert.Equal(ShouldDisplayLastReturn.Display, tree.ShouldDisplayLast(first))
+        Assert.Equal(ShouldDisplayLastReturn.DoNotDisplay, tree.ShouldDisplayLast(last))
+        Assert.Equal(ShouldDisplayLastReturn.DoNotDisplay, tree.ShouldDisplayLast(nested))
         Assert.Equal(ShouldDisplayLastReturn.Unknown, tree.ShouldDisplayLast(Guid.NewGuid.ToString))
     End Sub
 

@@ -101,14 +101,14 @@ Public Class GenericObjectTree
     ''' </summary>
     ''' <param name="uniqueID">The identifier (guid) of the item in question</param>
     ''' <returns>A ShouldDisplayLastReturn enum value, children should be checked
-    ''' to see if there has been a parse of and if so then return -1 for do not
-    ''' display or 0 for display. If false, default value, or the end of list has
+    ''' to see if there has been a parse of and if so then return DoNotDisplay for do not
+    ''' display or Display for display. If false, default value, or the end of list has
     ''' not been reached then return unknown.</returns>
     Public Overridable Function ShouldDisplayLast(ByVal uniqueID As String) As ShouldDisplayLastReturn
         For Each key In Me.Keys
             If Me(key).ContainsKey(uniqueID) Then
                 If uniqueID = Me(key).GetLastKey() Then
-                    Return -1
+                    Return ShouldDisplayLastReturn.DoNotDisplay
                 Else
                     Return ShouldDisplayLastReturn.Display
                 End If
