@@ -4,10 +4,10 @@
 Public Class SiteTests
     Implements IClassFixture(Of Site)
 
-    Private Shared Function CreateRoot(ByVal kind As String) As SitePage
+    Private Shared Function CreateRoot(ByVal kind As String, Optional ByVal tag As String = "root") As SitePage
         Dim page As New SitePage()
         page.Post("dd1_Create", "dd1_Create", kind)
-        page.Post("", page.Typed("Create", "root").Concat({"CreateButton", "Create"}).ToArray())
+        page.Post("", page.Typed("Create", tag).Concat({"CreateButton", "Create"}).ToArray())
         Return page
     End Function
 
@@ -43,17 +43,18 @@ Public Class SiteTests
     End Sub
 
     <Theory()> _
-    <InlineData("MusicFile", "Music File", "Song Name : Name root")> _
-    <InlineData("Picture", "Picture", "Image Name : Name root")> _
-    <InlineData("Favorite", "Favorite", "WebSite : Website root")> _
-    <InlineData("Video", "Video", "Directors : Directors root")> _
-    <InlineData("WordDocument", "Word Document", "Open Document: Name root")> _
+    <InlineData("MusicFile", "Music File", "Song Name : Name &quot;root&quot; &amp; co")> _
+    <InlineData("Picture", "Picture", "alt=""Name &quot;root&quot; &amp; co""")> _
+    <InlineData("Favorite", "Favorite", "WebSite : Website &quot;root&quot; &amp; co")> _
+    <InlineData("Video", "Video", "Directors : Directors &quot;root&quot; &amp; co")> _
+    <InlineData("WordDocument", "Word Document", "Open Document: Name &quot;root&quot; &amp; co")> _
     Public Sub CreateShowsTheRootWithTheValuesTyped(ByVal kind As String, ByVal title As String, ByVal shown As String)
-        Dim page As SitePage = CreateRoot(kind)
+        Dim page As SitePage = CreateRoot(kind, """root"" & co")
 
         Assert.Single(page.NodeKeys())
         Assert.Contains("<div class=""DisplayBox_title"">" & title & "</div>", page.Html)
         Assert.Contains(shown, page.Html)
+        Assert.Contains("=""URL &quot;root&quot; &amp; co""", page.Html)
     End Sub
 
     <Fact()> _

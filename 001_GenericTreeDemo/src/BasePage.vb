@@ -230,7 +230,7 @@ Public Class BasePage
 
         Dim litbox As New Literal
         litbox.ID = "lit1_" & uniqueidentifier.ToString
-        litbox.Text = "<div class=""DisplayBox_outer""><div class=""DisplayBox_title"">Music File</div><div class=""DisplayBox_inner""><br />ID : " & uniqueidentifier & "<br />Song Name : " & file.Name & "<br />Artist : " & file.Artist & "<br />Quality : " & file.Quality & "<br />Size : " & file.Size & "<br />Length : " & file.Length & "<br /><a href=""" & file.URL & """>listen</a><br /><br /><hr />"
+        litbox.Text = "<div class=""DisplayBox_outer""><div class=""DisplayBox_title"">Music File</div><div class=""DisplayBox_inner""><br />ID : " & uniqueidentifier & "<br />Song Name : " & Server.HtmlEncode(file.Name) & "<br />Artist : " & Server.HtmlEncode(file.Artist) & "<br />Quality : " & Server.HtmlEncode(file.Quality) & "<br />Size : " & Server.HtmlEncode(file.Size) & "<br />Length : " & Server.HtmlEncode(file.Length) & "<br /><a href=""" & Server.HtmlEncode(file.URL) & """>listen</a><br /><br /><hr />"
 
         TreeDisplayPlc.Controls.Add(litbox)
 
@@ -244,7 +244,7 @@ Public Class BasePage
 
         Dim litbox As New Literal
         litbox.ID = "lit1_" & uniqueidentifier.ToString
-        litbox.Text = "<div class=""DisplayBox_outer""><div class=""DisplayBox_title"">Picture</div><div class=""DisplayBox_inner""><img src=""" & file.URL & """ alt=""" & file.Name & """ width=""80px;"" /><br />ID : " & uniqueidentifier & "<br />Image Name : " & file.Name & "<br />Size : " & file.Size & "<br /><br /><hr />"
+        litbox.Text = "<div class=""DisplayBox_outer""><div class=""DisplayBox_title"">Picture</div><div class=""DisplayBox_inner""><img src=""" & Server.HtmlEncode(file.URL) & """ alt=""" & Server.HtmlEncode(file.Name) & """ width=""80px;"" /><br />ID : " & uniqueidentifier & "<br />Image Name : " & Server.HtmlEncode(file.Name) & "<br />Size : " & Server.HtmlEncode(file.Size) & "<br /><br /><hr />"
         TreeDisplayPlc.Controls.Add(litbox)
 
         RenderDisplayBoxCommon(uniqueidentifier)
@@ -257,7 +257,7 @@ Public Class BasePage
 
         Dim litbox As New Literal
         litbox.ID = "lit1_" & uniqueidentifier.ToString
-        litbox.Text = "<div class=""DisplayBox_outer""><div class=""DisplayBox_title"">Favorite</div><div class=""DisplayBox_inner""><br />ID : " & uniqueidentifier & "<br />Name : " & file.Name & "<br />WebSite : " & file.Website & "<br /><a href=""" & file.URL & """>Goto URL: " & file.Name & "</a><br /><br /><hr />"
+        litbox.Text = "<div class=""DisplayBox_outer""><div class=""DisplayBox_title"">Favorite</div><div class=""DisplayBox_inner""><br />ID : " & uniqueidentifier & "<br />Name : " & Server.HtmlEncode(file.Name) & "<br />WebSite : " & Server.HtmlEncode(file.Website) & "<br /><a href=""" & Server.HtmlEncode(file.URL) & """>Goto URL: " & Server.HtmlEncode(file.Name) & "</a><br /><br /><hr />"
         TreeDisplayPlc.Controls.Add(litbox)
 
         RenderDisplayBoxCommon(uniqueidentifier)
@@ -270,7 +270,7 @@ Public Class BasePage
 
         Dim litbox As New Literal
         litbox.ID = "lit1_" & uniqueidentifier.ToString
-        litbox.Text = "<div class=""DisplayBox_outer""><div class=""DisplayBox_title"">Video</div><div class=""DisplayBox_inner""><br />ID : " & uniqueidentifier & "<br />Name : " & file.Name & "<br />Actors : " & file.Actors & "<br />Directors : " & file.Directors & "<br />Resolution : " & file.Resolution & "<br />Runtime : " & file.Runtime & "<br />Size : " & file.Size & "<br /><a href=""" & file.URL & """>Open Video: " & file.Name & "</a><br /><br /><hr />"
+        litbox.Text = "<div class=""DisplayBox_outer""><div class=""DisplayBox_title"">Video</div><div class=""DisplayBox_inner""><br />ID : " & uniqueidentifier & "<br />Name : " & Server.HtmlEncode(file.Name) & "<br />Actors : " & Server.HtmlEncode(file.Actors) & "<br />Directors : " & Server.HtmlEncode(file.Directors) & "<br />Resolution : " & Server.HtmlEncode(file.Resolution) & "<br />Runtime : " & Server.HtmlEncode(file.Runtime) & "<br />Size : " & Server.HtmlEncode(file.Size) & "<br /><a href=""" & Server.HtmlEncode(file.URL) & """>Open Video: " & Server.HtmlEncode(file.Name) & "</a><br /><br /><hr />"
         TreeDisplayPlc.Controls.Add(litbox)
 
 
@@ -282,7 +282,7 @@ Public Class BasePage
     Private Sub DisplayWordDocumentBox(ByVal file As WordDocument, ByVal uniqueidentifier As String)
         Dim litbox As New Literal
         litbox.ID = "lit1_" & uniqueidentifier.ToString
-        litbox.Text = "<div class=""DisplayBox_outer""><div class=""DisplayBox_title"">Word Document</div><div class=""DisplayBox_inner""><br />ID : " & uniqueidentifier & "<br />Name : " & file.Name & "<br /><a href=""" & file.URL & """>Open Document: " & file.Name & "</a><br /><br /><hr />"
+        litbox.Text = "<div class=""DisplayBox_outer""><div class=""DisplayBox_title"">Word Document</div><div class=""DisplayBox_inner""><br />ID : " & uniqueidentifier & "<br />Name : " & Server.HtmlEncode(file.Name) & "<br /><a href=""" & Server.HtmlEncode(file.URL) & """>Open Document: " & Server.HtmlEncode(file.Name) & "</a><br /><br /><hr />"
         TreeDisplayPlc.Controls.Add(litbox)
 
 
