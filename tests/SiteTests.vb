@@ -80,7 +80,7 @@ Public Class SiteTests
             page.Post("", "Filename", "", "SaveClick", "Save")
             Assert.DoesNotContain(Directory.GetFiles(Site.FilesFolder), Function(f) f.EndsWith(Path.DirectorySeparatorChar & ".dat"))
 
-            page.Post("", "Filename", name, "SaveClick", "Save")
+            page.Post("", "Filename", "folder/" & name, "SaveClick", "Save")
             Assert.True(File.Exists(Path.Combine(Site.FilesFolder, name & ".dat")))
             Assert.Contains(">" & name & ".dat</option>", page.Html)
         Finally

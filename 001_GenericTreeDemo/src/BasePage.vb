@@ -358,7 +358,7 @@ Public Class BasePage
     Protected Sub SaveClick_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveClick.Click
 
         If Filename.Text <> String.Empty Then
-            FileObjectSerializer.SaveObject(CurrentFileTree, Server.MapPath("~/files/") & Filename.Text & ".dat", False)
+            FileObjectSerializer.SaveObject(CurrentFileTree, Server.MapPath("~/files/") & IO.Path.GetFileName(Filename.Text) & ".dat", False)
         End If
         GetSavedTrees()
 
@@ -383,7 +383,7 @@ Public Class BasePage
 
         If Request.Form("FileList") <> "< choose >" Then
             Dim fos As New FileObjectSerializer
-            CurrentFileTree = fos.LoadObject(Request.Form("FileList"))
+            CurrentFileTree = fos.LoadObject(Server.MapPath("~/files/") & IO.Path.GetFileName(Request.Form("FileList")))
             DisplayCurrentFileTree(CurrentFileTree.FindNodeByUniqueIdentifier(CurrentFileTree.GetRootKey), CurrentFileTree.GetRootKey, True)
         End If
 
