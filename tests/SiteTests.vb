@@ -32,6 +32,9 @@ Public Class SiteTests
         Assert.Contains("<select name=""dd1_Create""", page.Html)
         Assert.Contains("name=""CreateButton""", page.Html)
         Assert.Equal("< choose >", page.Fields("FileList"))
+
+        page.Post("", "CreateButton", "Create")
+        Assert.Empty(page.NodeKeys())
     End Sub
 
     <Fact()> _
@@ -79,6 +82,9 @@ Public Class SiteTests
         Try
             page.Post("", "Filename", "", "SaveClick", "Save")
             Assert.DoesNotContain(Directory.GetFiles(Site.FilesFolder), Function(f) f.EndsWith(Path.DirectorySeparatorChar & ".dat"))
+            Dim noTree As New SitePage()
+            noTree.Post("", "Filename", name, "SaveClick", "Save")
+            Assert.False(File.Exists(Path.Combine(Site.FilesFolder, name & ".dat")))
 
             page.Post("", "Filename", "folder/" & name, "SaveClick", "Save")
             Assert.True(File.Exists(Path.Combine(Site.FilesFolder, name & ".dat")))

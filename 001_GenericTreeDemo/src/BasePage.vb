@@ -165,7 +165,9 @@ Public Class BasePage
 
         End Select
 
-        DisplayCurrentFileTree(CurrentFileTree.FindNodeByUniqueIdentifier(CurrentFileTree.GetRootKey), CurrentFileTree.GetRootKey, True)
+        If Not CurrentFileTree Is Nothing Then
+            DisplayCurrentFileTree(CurrentFileTree.FindNodeByUniqueIdentifier(CurrentFileTree.GetRootKey), CurrentFileTree.GetRootKey, True)
+        End If
 
     End Sub
 
@@ -357,7 +359,7 @@ Public Class BasePage
 
     Protected Sub SaveClick_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveClick.Click
 
-        If Filename.Text <> String.Empty Then
+        If Filename.Text <> String.Empty AndAlso Not CurrentFileTree Is Nothing Then
             FileObjectSerializer.SaveObject(CurrentFileTree, Server.MapPath("~/files/") & IO.Path.GetFileName(Filename.Text) & ".dat", False)
         End If
         GetSavedTrees()
