@@ -9,7 +9,7 @@ Public Class BasePage
     Inherits Page
 
     Public TreeDisplayPlc As PlaceHolder
-    Public CreateHolder As pLACEHOLDER
+    Public CreateHolder As PlaceHolder
 
 
     Public dd1_Create As DropDownList
