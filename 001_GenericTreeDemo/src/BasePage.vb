@@ -426,16 +426,16 @@ Public Class BasePage
     End Sub
 
     Private Sub DisplayCommonChooser(ByVal uniqueidentifier As String)
-        Dim btn1 As New DropDownList
-        btn1.Items.Add("< choose >")
-        btn1.Items.Add("MusicFile")
-        btn1.Items.Add("Picture")
-        btn1.Items.Add("Favorite")
-        btn1.Items.Add("Video")
-        btn1.Items.Add("WordDocument")
-        btn1.AutoPostBack = True
-        btn1.ID = "dd1_" & uniqueidentifier.ToString
-        TreeDisplayPlc.Controls.Add(btn1)
+        Dim chooser As New DropDownList
+        chooser.Items.Add("< choose >")
+        chooser.Items.Add("MusicFile")
+        chooser.Items.Add("Picture")
+        chooser.Items.Add("Favorite")
+        chooser.Items.Add("Video")
+        chooser.Items.Add("WordDocument")
+        chooser.AutoPostBack = True
+        chooser.ID = "dd1_" & uniqueidentifier.ToString
+        TreeDisplayPlc.Controls.Add(chooser)
     End Sub
 #End Region
 
