@@ -231,7 +231,7 @@ Public Class BasePage
     Private Sub DisplayMusicBox(ByVal file As MusicFile, ByVal uniqueidentifier As String)
 
         Dim litbox As New Literal
-        litbox.ID = "lit1_" & uniqueidentifier.ToString
+        litbox.ID = "lit1_" & uniqueidentifier
         litbox.Text = "<div class=""DisplayBox_outer""><div class=""DisplayBox_title"">Music File</div><div class=""DisplayBox_inner""><br />ID : " & uniqueidentifier & "<br />Song Name : " & Server.HtmlEncode(file.Name) & "<br />Artist : " & Server.HtmlEncode(file.Artist) & "<br />Quality : " & Server.HtmlEncode(file.Quality) & "<br />Size : " & Server.HtmlEncode(file.Size) & "<br />Length : " & Server.HtmlEncode(file.Length) & "<br /><a href=""" & Server.HtmlEncode(file.URL) & """>listen</a><br /><br /><hr />"
 
         TreeDisplayPlc.Controls.Add(litbox)
@@ -245,7 +245,7 @@ Public Class BasePage
     Private Sub DisplayPictureBox(ByVal file As Picture, ByVal uniqueidentifier As String)
 
         Dim litbox As New Literal
-        litbox.ID = "lit1_" & uniqueidentifier.ToString
+        litbox.ID = "lit1_" & uniqueidentifier
         litbox.Text = "<div class=""DisplayBox_outer""><div class=""DisplayBox_title"">Picture</div><div class=""DisplayBox_inner""><img src=""" & Server.HtmlEncode(file.URL) & """ alt=""" & Server.HtmlEncode(file.Name) & """ width=""80px;"" /><br />ID : " & uniqueidentifier & "<br />Image Name : " & Server.HtmlEncode(file.Name) & "<br />Size : " & Server.HtmlEncode(file.Size) & "<br /><br /><hr />"
         TreeDisplayPlc.Controls.Add(litbox)
 
@@ -258,7 +258,7 @@ Public Class BasePage
 
 
         Dim litbox As New Literal
-        litbox.ID = "lit1_" & uniqueidentifier.ToString
+        litbox.ID = "lit1_" & uniqueidentifier
         litbox.Text = "<div class=""DisplayBox_outer""><div class=""DisplayBox_title"">Favorite</div><div class=""DisplayBox_inner""><br />ID : " & uniqueidentifier & "<br />Name : " & Server.HtmlEncode(file.Name) & "<br />WebSite : " & Server.HtmlEncode(file.Website) & "<br /><a href=""" & Server.HtmlEncode(file.URL) & """>Goto URL: " & Server.HtmlEncode(file.Name) & "</a><br /><br /><hr />"
         TreeDisplayPlc.Controls.Add(litbox)
 
@@ -271,7 +271,7 @@ Public Class BasePage
 
 
         Dim litbox As New Literal
-        litbox.ID = "lit1_" & uniqueidentifier.ToString
+        litbox.ID = "lit1_" & uniqueidentifier
         litbox.Text = "<div class=""DisplayBox_outer""><div class=""DisplayBox_title"">Video</div><div class=""DisplayBox_inner""><br />ID : " & uniqueidentifier & "<br />Name : " & Server.HtmlEncode(file.Name) & "<br />Actors : " & Server.HtmlEncode(file.Actors) & "<br />Directors : " & Server.HtmlEncode(file.Directors) & "<br />Resolution : " & Server.HtmlEncode(file.Resolution) & "<br />Runtime : " & Server.HtmlEncode(file.Runtime) & "<br />Size : " & Server.HtmlEncode(file.Size) & "<br /><a href=""" & Server.HtmlEncode(file.URL) & """>Open Video: " & Server.HtmlEncode(file.Name) & "</a><br /><br /><hr />"
         TreeDisplayPlc.Controls.Add(litbox)
 
@@ -283,7 +283,7 @@ Public Class BasePage
 
     Private Sub DisplayWordDocumentBox(ByVal file As WordDocument, ByVal uniqueidentifier As String)
         Dim litbox As New Literal
-        litbox.ID = "lit1_" & uniqueidentifier.ToString
+        litbox.ID = "lit1_" & uniqueidentifier
         litbox.Text = "<div class=""DisplayBox_outer""><div class=""DisplayBox_title"">Word Document</div><div class=""DisplayBox_inner""><br />ID : " & uniqueidentifier & "<br />Name : " & Server.HtmlEncode(file.Name) & "<br /><a href=""" & Server.HtmlEncode(file.URL) & """>Open Document: " & Server.HtmlEncode(file.Name) & "</a><br /><br /><hr />"
         TreeDisplayPlc.Controls.Add(litbox)
 
@@ -397,7 +397,7 @@ Public Class BasePage
         WriteLitToPanel("<br />" & name & " : <br />", plc)
 
         Dim txtBox As New TextBox
-        txtBox.ID = "tb" & name & "_" & uniqueidentifier.ToString
+        txtBox.ID = "tb" & name & "_" & uniqueidentifier
         DirectCast(Me.FindControl(plc), PlaceHolder).Controls.Add(txtBox)
 
     End Sub
@@ -418,7 +418,7 @@ Public Class BasePage
     Private Sub DisplayCommonAddButton(ByVal uniqueidentifier As String)
 
         Dim btn1 As New Button
-        btn1.ID = "bt1_" & uniqueidentifier.ToString
+        btn1.ID = "bt1_" & uniqueidentifier
         btn1.Text = "Add A Child"
         AddHandler btn1.Click, AddressOf CreateButtonChild_Click
         TreeDisplayPlc.Controls.Add(btn1)
@@ -434,7 +434,7 @@ Public Class BasePage
         chooser.Items.Add("Video")
         chooser.Items.Add("WordDocument")
         chooser.AutoPostBack = True
-        chooser.ID = "dd1_" & uniqueidentifier.ToString
+        chooser.ID = "dd1_" & uniqueidentifier
         TreeDisplayPlc.Controls.Add(chooser)
     End Sub
 #End Region
