@@ -174,7 +174,6 @@ Public Class BasePage
     Protected Sub CreateButtonChild_Click(ByVal sender As Object, ByVal e As System.EventArgs)
 
         Dim rowname As String = DirectCast(sender, Button).ID.Remove(0, 4)
-        Dim newnode As String
 
 
         Select Case Request.Form("dd1_" & rowname)
@@ -186,7 +185,7 @@ Public Class BasePage
 
                     newFile.GetType.InvokeMember(propertyitem.Name, BindingFlags.SetProperty, Nothing, newFile, New Object() {Request.Form("tb" & propertyitem.Name & "_" & rowname)})
                 Next
-                newnode = CurrentFileTree.FindNodeByUniqueIdentifier(rowname).AddChild(newFile)
+                CurrentFileTree.FindNodeByUniqueIdentifier(rowname).AddChild(newFile)
             Case "Picture"
                 Dim newFile As New Picture
                 Dim properties As PropertyInfo() = newFile.GetType().GetProperties(BindingFlags.Instance Or BindingFlags.Public)
@@ -194,7 +193,7 @@ Public Class BasePage
 
                     newFile.GetType.InvokeMember(propertyitem.Name, BindingFlags.SetProperty, Nothing, newFile, New Object() {Request.Form("tb" & propertyitem.Name & "_" & rowname)})
                 Next
-                newnode = CurrentFileTree.FindNodeByUniqueIdentifier(rowname).AddChild(newFile)
+                CurrentFileTree.FindNodeByUniqueIdentifier(rowname).AddChild(newFile)
             Case "Favorite"
                 Dim newFile As New Favorite
                 Dim properties As PropertyInfo() = newFile.GetType().GetProperties(BindingFlags.Instance Or BindingFlags.Public)
@@ -202,7 +201,7 @@ Public Class BasePage
 
                     newFile.GetType.InvokeMember(propertyitem.Name, BindingFlags.SetProperty, Nothing, newFile, New Object() {Request.Form("tb" & propertyitem.Name & "_" & rowname)})
                 Next
-                newnode = CurrentFileTree.FindNodeByUniqueIdentifier(rowname).AddChild(newFile)
+                CurrentFileTree.FindNodeByUniqueIdentifier(rowname).AddChild(newFile)
             Case "Video"
                 Dim newFile As New Video
                 Dim properties As PropertyInfo() = newFile.GetType().GetProperties(BindingFlags.Instance Or BindingFlags.Public)
@@ -210,7 +209,7 @@ Public Class BasePage
 
                     newFile.GetType.InvokeMember(propertyitem.Name, BindingFlags.SetProperty, Nothing, newFile, New Object() {Request.Form("tb" & propertyitem.Name & "_" & rowname)})
                 Next
-                newnode = CurrentFileTree.FindNodeByUniqueIdentifier(rowname).AddChild(newFile)
+                CurrentFileTree.FindNodeByUniqueIdentifier(rowname).AddChild(newFile)
             Case "WordDocument"
                 Dim newFile As New WordDocument
                 Dim properties As PropertyInfo() = newFile.GetType().GetProperties(BindingFlags.Instance Or BindingFlags.Public)
@@ -218,7 +217,7 @@ Public Class BasePage
 
                     newFile.GetType.InvokeMember(propertyitem.Name, BindingFlags.SetProperty, Nothing, newFile, New Object() {Request.Form("tb" & propertyitem.Name & "_" & rowname)})
                 Next
-                newnode = CurrentFileTree.FindNodeByUniqueIdentifier(rowname).AddChild(newFile)
+                CurrentFileTree.FindNodeByUniqueIdentifier(rowname).AddChild(newFile)
             Case Else
 
         End Select
