@@ -312,40 +312,35 @@ Public Class BasePage
         Select Case Request.Form("dd1_" & uniqueidentifier)
 
             Case "MusicFile"
-                Dim newFile As New MusicFile
-                Dim properties As PropertyInfo() = newFile.GetType().GetProperties(BindingFlags.Instance Or BindingFlags.Public)
+                Dim properties As PropertyInfo() = GetType(MusicFile).GetProperties(BindingFlags.Instance Or BindingFlags.Public)
                 For Each propertyitem As PropertyInfo In properties
 
                     Me.DisplayTextBox(propertyitem.Name, uniqueidentifier, plc)
 
                 Next
             Case "Picture"
-                Dim newFile As New Picture
-                Dim properties As PropertyInfo() = newFile.GetType().GetProperties(BindingFlags.Instance Or BindingFlags.Public)
+                Dim properties As PropertyInfo() = GetType(Picture).GetProperties(BindingFlags.Instance Or BindingFlags.Public)
                 For Each propertyitem As PropertyInfo In properties
 
                     Me.DisplayTextBox(propertyitem.Name, uniqueidentifier, plc)
 
                 Next
             Case "Favorite"
-                Dim newFile As New Favorite
-                Dim properties As PropertyInfo() = newFile.GetType().GetProperties(BindingFlags.Instance Or BindingFlags.Public)
+                Dim properties As PropertyInfo() = GetType(Favorite).GetProperties(BindingFlags.Instance Or BindingFlags.Public)
                 For Each propertyitem As PropertyInfo In properties
 
                     Me.DisplayTextBox(propertyitem.Name, uniqueidentifier, plc)
 
                 Next
             Case "Video"
-                Dim newFile As New Video
-                Dim properties As PropertyInfo() = newFile.GetType().GetProperties(BindingFlags.Instance Or BindingFlags.Public)
+                Dim properties As PropertyInfo() = GetType(Video).GetProperties(BindingFlags.Instance Or BindingFlags.Public)
                 For Each propertyitem As PropertyInfo In properties
 
                     Me.DisplayTextBox(propertyitem.Name, uniqueidentifier, plc)
 
                 Next
             Case "WordDocument"
-                Dim newFile As New WordDocument
-                Dim properties As PropertyInfo() = newFile.GetType().GetProperties(BindingFlags.Instance Or BindingFlags.Public)
+                Dim properties As PropertyInfo() = GetType(WordDocument).GetProperties(BindingFlags.Instance Or BindingFlags.Public)
                 For Each propertyitem As PropertyInfo In properties
 
                     Me.DisplayTextBox(propertyitem.Name, uniqueidentifier, plc)
